@@ -270,7 +270,7 @@ Public Class frmExcelPrintCount
 
     Private Sub TxtFileExcel_DragDrop(sender As Object, e As DragEventArgs) Handles TxtFileExcel.DragDrop
         Dim strFile() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
-        Dim Attr As FileAttributes = System.IO.File.GetAttributes("C:\")
+        Dim Attr As FileAttributes = System.IO.File.GetAttributes(Path.GetPathRoot(pGetAppPath()))
         Dim strMessage As String = "フォルダは追加できません."
         Dim int As Integer = 0
 
