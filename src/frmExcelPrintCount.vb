@@ -455,9 +455,9 @@ EndPro:
             For Each objWsheet In objWbook.Sheets
                 CmbSheet.Items.Add(objWsheet.Name)
             Next
+            bolRetBook = True
 
 endPro:
-            bolRetBook = True
 
         Catch e As Exception
             strMessageName = "ChkFileExcel.でエラーがありました."
