@@ -27,8 +27,8 @@ Public Class Workbook
         ActiveSheet = Sheets(objBook.ActiveSheetIndex)
     End Sub
 
-    ' The file name, with its extension.
-    Public ReadOnly Property Name As String
+    ' The file name, with its extension, for PrintOut.
+    Friend ReadOnly Property Name As String
 
     ' The sheets in the workbook's order.
     Public ReadOnly Property Sheets As New List(Of Worksheet)
