@@ -340,6 +340,7 @@ EndPro:
     End Sub
 
     Private Sub LstFileExcel_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LstFileExcel.SelectedIndexChanged
+        If mbolEvents Then Exit Sub
         If LstFileExcel.Items.Count = 0 Then Exit Sub
         If LstFileExcel.SelectedIndex = -1 Then Exit Sub
 

@@ -28,7 +28,7 @@ Public Class JobTests
         Assert.Equal("Excel ver:" & GetType(Microsoft.Office.Interop.Excel.Application).Assembly.GetName().Version.ToString(), Frm.lblMessageStatus.Text)
         Assert.NotNull(Frm.PictureExcel.Image)
         Assert.NotNull(Frm.CmdPrint.Image)
-        Assert.Equal("", Frm.lblDefaultPrinterName.Text)
+        Assert.Equal(New Printing.PrinterSettings().PrinterName, Frm.lblDefaultPrinterName.Text)
         Assert.Equal({strBook, "/z.xlsx"}, Frm.LstFileExcel.Items.Cast(Of String).ToArray())
         Assert.Equal(strBook, Frm.TxtFileExcel.Text)
         Assert.Equal({ACTIVE, "A", "B"}, Sheets())

@@ -60,6 +60,19 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub Print_AfterARecentPick_PrintsTheWorkbookNamedSince()
+        Dim strPicked As String = Book("p.xlsx", 0, "", "A")
+        Dim strChosen As String = Book("c.xlsx", 0, "", "A")
+        Open()
+        Frm.LstFileExcel.Items.Add(strPicked)
+        Frm.LstFileExcel.SelectedItem = strPicked
+
+        Ready(strChosen)
+        Assert.Equal(3, Printed(Sub() Frm.CmdPrint.PerformClick()).Where(Function(l) l.Contains("book=""c.xlsx""")).Count)
+        Assert.Equal(strChosen, Frm.TxtFileExcel.Text)
+    End Sub
+
+    <Fact>
     Public Sub Print_UsesTheActiveOrNamedSheet_MessagesForMissingSheetOrUnopenableFile()
         Dim strBook As String = Book("a.xlsx", 1, "", "A", "B")
         Dim lstLines As List(Of String) = Nothing
