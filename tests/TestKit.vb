@@ -100,8 +100,11 @@ Public MustInherit Class FormTest
                 objForm.CancelButton.PerformClick()
             Else
                 Dim objName As ComboBox = AllControls(objForm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox))
-                objName.Text = mstrFile
-                objForm.AcceptButton.PerformClick()
+                ' Into the file's folder first: Mono refuses a file while the folder shown doesn't exist.
+                For Each strName As String In {Path.GetDirectoryName(mstrFile), mstrFile}
+                    objName.Text = strName
+                    objForm.AcceptButton.PerformClick()
+                Next
             End If
         Next
     End Sub
