@@ -448,8 +448,8 @@ EndPro:
             End If
 
             objWbook = objExcel.ActiveWorkbook
-            ' This is set only once a workbook is obtained, so Close and Quit below run only when
-            ' there is a workbook to close.
+            ' This is set only once a workbook is obtained, so Close below runs only when there is
+            ' a workbook to close. Quit runs either way.
             bolRetSheet = True
 
 
@@ -472,9 +472,9 @@ endPro:
             ' leave the file untouched.
             objWbook.Saved = True
             objWbook.Close()
-            objExcel.DisplayAlerts = True
-            objExcel.Quit()
         End If
+        objExcel.DisplayAlerts = True
+        objExcel.Quit()
 
         ' Marks whether the sheet list was fetched. This flag is also saved as "CHKEXCELFILE:".
         lblGetInfo.Visible = bolRetBook
@@ -1041,9 +1041,9 @@ endPro:
             ' footer changes made for counting are never written back to the file.
             objWbook.Saved = True
             objWbook.Close()
-            objExcel.DisplayAlerts = True
-            objExcel.Quit()
         End If
+        objExcel.DisplayAlerts = True
+        objExcel.Quit()
 
         If eRet = eRetCode.failed Then
             Call MessageBox.Show(Me, strMessage, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1068,7 +1068,7 @@ endPro:
     ''' </summary>
     Private Sub SetExcelVersion()
 
-        Dim objExcel As New Excel.Application
+        Dim objExcel As Excel.Application = Nothing
 
         Try
             objExcel = New Excel.Application
