@@ -893,17 +893,17 @@ endPro:
 
         Dim bolRetSheet As Boolean = False
 
-        Dim dblCount As Integer = 0
-        Dim dblNum As Integer = pIn2Number(TxtNum.Text)
+        Dim intCount As Integer = 0
+        Dim intNum As Integer = pIn2Number(TxtNum.Text)
 
-        Dim dblFontSize As Integer = pIn2Number(CmbFontSize.Text)
+        Dim intFontSize As Integer = pIn2Number(CmbFontSize.Text)
         Dim intHeadFoot As Integer = 0
         Dim strText As String = ""
         Dim strPageNumPut As String = CmbPagePut.Text
         Dim strBefText As String = ""
 
         ' Sizes below 10 are raised to 10, the smallest entry in the list.
-        If dblFontSize < 10 Then dblFontSize = 10
+        If intFontSize < 10 Then intFontSize = 10
 
 
         Try
@@ -952,7 +952,7 @@ endPro:
 
             ' The maximum is one above the copy count, so the bar never reaches full while
             ' printing.
-            objProgressBar.Maximum = dblNum + 1
+            objProgressBar.Maximum = intNum + 1
             objProgressBar.Minimum = 0
             objProgressBar.Value = 0
             objProgressBar.Visible = True
@@ -975,17 +975,17 @@ endPro:
             End Select
 
 rtnCount:
-            For dblCount = 1 To dblNum
-                objProgressBar.Value = dblCount
+            For intCount = 1 To intNum
+                objProgressBar.Value = intCount
                 Application.DoEvents()
 
-                strText = dblCount.ToString & " / " & dblNum.ToString
+                strText = intCount.ToString & " / " & intNum.ToString
 
                 If strPageNumPut = mMSG_上書き Then
                     ' Overwrite mode drops the corner's own text and sets the size with Excel's
                     ' "&nn" header code. Size 12, copy 3 of 10 gives "&12 3 / 10". The space keeps
                     ' the counter digits from being read as part of the size code.
-                    strText = "&" & dblFontSize.ToString & " " & strText
+                    strText = "&" & intFontSize.ToString & " " & strText
                 ElseIf strPageNumPut = mMSG_追加改行 Then
                     ' vbCr is the line break inside an Excel header or footer, so the counter goes
                     ' on a new line under the original text.
