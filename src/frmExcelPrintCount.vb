@@ -383,7 +383,6 @@ EndPro:
     ''' field at fault.
     ''' </summary>
     Private Function ChkForm() As eRetCode
-        Dim eRet As eRetCode = eRetCode.ok
         Dim strMessage As String = ""
         Dim bolEx As Boolean = False
 
@@ -417,7 +416,7 @@ EndPro:
             Return eRetCode.failed
         End If
 
-        Return eRet
+        Return eRetCode.ok
     End Function
 
     Private Sub ChkFileExcel(ByVal strFileExcel As String)
@@ -490,7 +489,6 @@ endPro:
 
     Private Sub GetSaveFormSetting(ByVal bolGet As eGetSave)
         Dim str_nas_path As String = pGetPath2GalratecAppSettingExeRoute()
-        Dim dblNum As Double
         Dim intLen As Integer
         Dim strFileName As String
         Dim strText As String
@@ -663,7 +661,7 @@ endPro:
                 objWrite.WriteLine("BottomCenter:" & rdoBottomCenter.Checked.ToString)
                 objWrite.WriteLine("BottomRight:" & rdoBottomRight.Checked.ToString)
                 objWrite.WriteLine("NUM:" & TxtNum.Text)
-                objWrite.WriteLine("FONTSIZE:" & CmbFontSize.Text.ToString)
+                objWrite.WriteLine("FONTSIZE:" & CmbFontSize.Text)
                 objWrite.WriteLine("SEET_NAME:" & CmbSheet.Text)
                 objWrite.WriteLine("PAGEPUT:" & CmbPagePut.Text)
                 objWrite.WriteLine("CHKEXCELFILE:" & lblGetInfo.Visible.ToString)
