@@ -272,7 +272,7 @@ Public Class frmExcelPrintCount
         Dim strFile() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
         Dim Attr As FileAttributes = System.IO.File.GetAttributes(Path.GetPathRoot(pGetAppPath()))
         Dim strMessage As String = "フォルダは追加できません."
-        Dim int As Integer = 0
+        Dim intFile As Integer = 0
 
         Application.DoEvents()
 
@@ -286,10 +286,10 @@ Public Class frmExcelPrintCount
             Else
                 TxtFileExcel.Text = strFile(0)
                 ' 1 marks that a file, not a folder, was dropped.
-                int = 1
+                intFile = 1
             End If
 
-            If int = 0 Then
+            If intFile = 0 Then
                 Call MessageBox.Show(Me, strMessage, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Else
                 Call pShowMessageLabel(Me, lblMessage, True, "Excelファイル情報を取得中です...", 3)
