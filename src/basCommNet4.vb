@@ -1,4 +1,3 @@
-Imports System.Net
 Module basCommNet4
     'Sleep
     'DoEventsをはさみDOS窓の固まりを防ぐ
